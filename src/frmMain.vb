@@ -287,15 +287,15 @@ Public Class frmMain
             If SelectedTunerItem.Name <> "" Then
                 Tuner = Me.Tuners.GetItem(CInt(SelectedTunerItem.Name))
 
-                ConfigureTunerForUseWithMCE(Tuner)
-
-                MsgBox("Tuner: '" & Tuner.DevName & " (" & Tuner.UserDefName & ") has been configured for use with MCE!", MsgBoxStyle.Information, "MCE Configuration complete!")
+                If ConfigureTunerForUseWithMCE(Tuner) = True Then
+                    MsgBox("Tuner: '" & Tuner.DevName & " (" & Tuner.UserDefName & ") has been configured for use with MCE!", MsgBoxStyle.Information, "MCE Configuration complete!")
+                End If
 
             End If
         End If
 
     End Sub
-    Private Sub ConfigureTunerForUseWithMCE(ByVal Tuner As Tuner)
+    Private Function ConfigureTunerForUseWithMCE(ByVal Tuner As Tuner) As Boolean
 
         Dim SameUserDefName As Boolean
 
@@ -315,7 +315,8 @@ Public Class frmMain
             Tuner.ConfigureNextRun = True
         Else
             MsgBox("There is already a tuner named: '" & txtUserDefName.Text & "' please choose another name!", MsgBoxStyle.Critical, "Tuner name exists!")
-            Exit Sub
+            ' False tells ConfigureTuners that nothing was configured.
+            Return False
         End If
 
         ' TunerList is keyed by ListID. The old entry must be removed before the updated tuner is
@@ -340,7 +341,8 @@ Public Class frmMain
         ' The list is rebuilt so the row colours and numbers match the new configuration state.
         GetTunersToListView()
 
-    End Sub
+        Return True
+    End Function
 
     Private Function ChangeUserDevName(ByVal Tuner As Tuner) As Boolean
 
