@@ -68,7 +68,6 @@ Partial Class frmMain
         Me.TabPage1.Controls.Add(Me.btnConfigure)
         Me.TabPage1.Controls.Add(Me.GroupBox2)
         Me.TabPage1.Controls.Add(Me.lstTuners)
-        Me.TabPage1.Controls.Add(Me.btnGetTuners)
         Me.TabPage1.Controls.Add(Me.GroupBox1)
         Me.TabPage1.Location = New System.Drawing.Point(4, 25)
         Me.TabPage1.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
@@ -190,7 +189,7 @@ Partial Class frmMain
         '
         'btnGetTuners
         '
-        Me.btnGetTuners.Location = New System.Drawing.Point(336, 476)
+        Me.btnGetTuners.Location = New System.Drawing.Point(345, 599)
         Me.btnGetTuners.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.btnGetTuners.Name = "btnGetTuners"
         Me.btnGetTuners.Size = New System.Drawing.Size(158, 32)
@@ -275,6 +274,7 @@ Partial Class frmMain
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(898, 655)
+        Me.Controls.Add(Me.btnGetTuners)
         Me.Controls.Add(Me.PictureBox1)
         Me.Controls.Add(Me.TabControl)
         Me.Font = New System.Drawing.Font("Trebuchet MS", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

@@ -87,7 +87,8 @@ Public Class frmMain
 
             ' When every tuner is unconfigured, the tab is locked, because at least one tuner must
             ' first be configured in MCE itself. With zero tuners both counts are 0, so this
-            ' branch runs as well.
+            ' branch runs as well. A later scan that finds a configured tuner unlocks it again.
+            TabControl.Enabled = True
             If Tuners.TunerList.Count = IndexCount Then
                 MsgBox("There has to be atleast one configured tuner in your system. Start MCE and configure one tuner, if you configured the tuner correctly u can use this program to configure the other tuners.", MsgBoxStyle.Critical, "No tuners configured by MCE!")
                 TabControl.Enabled = False
@@ -97,7 +98,7 @@ Public Class frmMain
                 TabControl.Enabled = False
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Tuners could not be listed!")
         End Try
 
 

@@ -132,6 +132,11 @@ Public Class FrmMainTests
             Assert.Equal({"No tuners configured by MCE!"}, GetTuners(Form))
             Assert.Equal(2, Find(Of ListView)(Form, "lstTuners").Items.Count)
             Assert.False(Find(Of TabControl)(Form, "TabControl").Enabled)
+
+            ' Once a tuner is configured in MCE, Get Tuners still works and unlocks the tab.
+            Seed(Analog, "0", "Analog TV Tuner", "Living room")
+            Assert.Empty(GetTuners(Form))
+            Assert.True(Find(Of TabControl)(Form, "TabControl").Enabled)
         End Using
     End Sub
 
