@@ -22,7 +22,7 @@ Public Class frmMain
 
         Dim TunerCount As Integer
 
-        Dim IndexCount As Integer
+        Dim NotConfiguredCount As Integer
 
         Try
             For Each Tuner In Me.Tuners.TunerList
@@ -46,9 +46,7 @@ Public Class frmMain
                     btnConfigure.Enabled = False
                     mnuConfigureTuner.Enabled = False
                 Else
-                    ' IndexCount counts tuners not yet configured for MCE. It is compared with the
-                    ' total count below.
-                    IndexCount = IndexCount + 1
+                    NotConfiguredCount = NotConfiguredCount + 1
                     Item.ForeColor = Drawing.Color.Red
                     ' This builds a bold copy of the item's current font. Unconfigured tuners are
                     ' shown red and bold.
@@ -89,7 +87,7 @@ Public Class frmMain
             ' first be configured in MCE itself. With zero tuners both counts are 0, so this
             ' branch runs as well. A later scan that finds a configured tuner unlocks it again.
             TabControl.Enabled = True
-            If Tuners.TunerList.Count = IndexCount Then
+            If Tuners.TunerList.Count = NotConfiguredCount Then
                 MsgBox("There has to be atleast one configured tuner in your system. Start MCE and configure one tuner, if you configured the tuner correctly u can use this program to configure the other tuners.", MsgBoxStyle.Critical, "No tuners configured by MCE!")
                 TabControl.Enabled = False
             End If
