@@ -343,7 +343,7 @@ Public Class frmMain
         Return True
     End Function
 
-    Private Function ChangeUserDevName(ByVal Tuner As Tuner) As Boolean
+    Private Function ChangeUserDefName(ByVal Tuner As Tuner) As Boolean
 
         Dim SameUserDefName As Boolean
         Dim TunerInList As Tuner
@@ -456,7 +456,7 @@ Public Class frmMain
                 If txtUserDefName.Text <> "" Then
                     TunerToChange = Me.Tuners.GetItem(CInt(SelectedTunerItem.Name))
 
-                    If ChangeUserDevName(TunerToChange) = True Then
+                    If ChangeUserDefName(TunerToChange) = True Then
                         DevFriendlyName = "'" & SelectedTunerItem.Text & "' has been changed into: '" & TunerToChange.DevName & " (" & TunerToChange.UserDefName & ")'"
                         MsgBox(DevFriendlyName, MsgBoxStyle.Information, "Tuner name changed!")
                     Else
