@@ -197,7 +197,6 @@ Public Class frmMain
             Item.UseItemStyleForSubItems = False
             lstTunerInfo.Items.Add(Item)
 
-            Item = New ListViewItem
             lstTunerInfo.Columns.Item(0).Width = -1
             lstTunerInfo.Columns.Item(1).Width = -1
         End If
@@ -347,7 +346,6 @@ Public Class frmMain
 
         Dim SameUserDefName As Boolean
         Dim TunerInList As Tuner
-        Dim ModifiedSuccesfully As Boolean = True
 
         ' The duplicate check and remove/re-add work as in ConfigureTunerForUseWithMCE. Only the
         ' UserDefName value is written here.
@@ -363,9 +361,8 @@ Public Class frmMain
 
         Else
             MsgBox("There is already a tuner named: '" & txtUserDefName.Text & "' please choose another name!", MsgBoxStyle.Critical, "Tuner name exists!")
-            ModifiedSuccesfully = False
             ' False tells btnSave_Click to report that the name did not change.
-            Return ModifiedSuccesfully
+            Return False
         End If
 
         For Each TunerInList In Me.Tuners.TunerList
@@ -381,7 +378,7 @@ Public Class frmMain
 
         GetTunersToListView()
 
-        Return ModifiedSuccesfully
+        Return True
     End Function
 
     Private Function ChangeEnabledForMCE(ByVal Tuner As Tuner) As Boolean
@@ -423,10 +420,6 @@ Public Class frmMain
     End Sub
 
     Private Sub SetDefaultUserSettingsValues(ByVal Tuner As Tuner)
-        Dim CurrTuner As Tuner
-
-        CurrTuner = Me.Tuners.GetItem(Me.Tuners.TunerList.Count)
-
         Tuner.EnabledForMCE = True
         Tuner.RecordPrefered = True
         Tuner.UseSTB = Nothing
@@ -440,7 +433,6 @@ Public Class frmMain
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        Dim DevFriendlyName As String
         Dim SelectedTunerItem As New ListViewItem
         Dim TunerToChange As Tuner
 
@@ -457,8 +449,7 @@ Public Class frmMain
                     TunerToChange = Me.Tuners.GetItem(CInt(SelectedTunerItem.Name))
 
                     If ChangeUserDefName(TunerToChange) = True Then
-                        DevFriendlyName = "'" & SelectedTunerItem.Text & "' has been changed into: '" & TunerToChange.DevName & " (" & TunerToChange.UserDefName & ")'"
-                        MsgBox(DevFriendlyName, MsgBoxStyle.Information, "Tuner name changed!")
+                        MsgBox("'" & SelectedTunerItem.Text & "' has been changed into: '" & TunerToChange.DevName & " (" & TunerToChange.UserDefName & ")'", MsgBoxStyle.Information, "Tuner name changed!")
                     Else
                         MsgBox("'" & SelectedTunerItem.Text & "' " & "has not changed!", MsgBoxStyle.Exclamation, "Tuner name not changed!")
                     End If
